@@ -463,7 +463,8 @@ Public Class Main
             Loop While Environment.TickCount - StartTime <= TimeOut
 
             ReDim inByte(RS232.BytesToRead - 1)
-            RS232.Read(inByte, 0, RS232.BytesToRead)
+            ' Mono's SerialPort.Read waits for a byte even when asked for none.
+            If inByte.Length > 0 Then RS232.Read(inByte, 0, RS232.BytesToRead)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "通訊異常", MessageBoxButtons.OK, MessageBoxIcon.Hand)
