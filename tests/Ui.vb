@@ -1,4 +1,5 @@
-' Helpers for the tests: a shown Main form, and an answerer for the modal dialogs it opens.
+' Helpers for the tests: a shown Main form, an answerer for the modal dialogs it opens, and the
+' module's end of the stand-in cable.
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 

@@ -1,6 +1,3 @@
-Option Strict On
-Option Explicit On
-
 Namespace My
 
     ' The program's start: MyType WindowsForms supplies Sub Main, which runs My.Application.

@@ -1,6 +1,3 @@
-Option Strict On
-Option Explicit On
-
 Namespace My
 
     ' The user settings of Settings.settings: the form's position and the port last used.
