@@ -28,18 +28,18 @@ Public Class ExitTests
         Try
             Dim config = RunAndExit(home)
             Dim saved = XDocument.Load(config)
-            Dim setting = Function(name As String) saved.Descendants("setting").Single(Function(s) s.@name = name).<value>.Value.Trim()
-            Assert.Equal("9600", setting("ComSpeed"))
-            Assert.Equal("", setting("ComPort"))
-            saved.Descendants("setting").Single(Function(s) s.@name = "FormX").<value>.Value = "50"
-            saved.Descendants("setting").Single(Function(s) s.@name = "FormY").<value>.Value = "60"
-            saved.Descendants("setting").Single(Function(s) s.@name = "ComSpeed").<value>.Value = "38400"
+            Dim setting = Function(name As String) saved.Descendants("setting").Single(Function(s) s.@name = name).<value>.Single()
+            Assert.Equal("9600", setting("ComSpeed").Value.Trim())
+            Assert.Equal("", setting("ComPort").Value.Trim())
+            setting("FormX").Value = "50"
+            setting("FormY").Value = "60"
+            setting("ComSpeed").Value = "38400"
             saved.Save(config)
 
             saved = XDocument.Load(RunAndExit(home))
-            Assert.Equal("50", setting("FormX"))
-            Assert.Equal("60", setting("FormY"))
-            Assert.Equal("38400", setting("ComSpeed"))
+            Assert.Equal("50", setting("FormX").Value.Trim())
+            Assert.Equal("60", setting("FormY").Value.Trim())
+            Assert.Equal("38400", setting("ComSpeed").Value.Trim())
         Finally
             IO.Directory.Delete(home, True)
         End Try

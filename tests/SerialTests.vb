@@ -1,4 +1,4 @@
-' Jobs 3 to 7 through the stand-in cable, the test playing the reader's end.
+' Jobs 3 to 7 through the stand-in cable, the test playing the module's end.
 
 Public Class SerialTests
 
@@ -19,7 +19,7 @@ Public Class SerialTests
                                           started = True
                                           poll.Stop()
                                           Try
-                                              during()
+                                              during?.Invoke()
                                           Catch ex As Exception
                                               failure = ex
                                           End Try
@@ -49,8 +49,7 @@ Public Class SerialTests
             Dim answers As New List(Of Byte())
             ' Card 131073 (high word 2, low word 1), type 5, registers from offset 5; then a function
             ' 6 frame, and one whose CRC is wrong.
-            Listening(form, Sub()
-                            End Sub,
+            Listening(form, Nothing,
                       New Task(Sub()
                                    wire.Send(WithCrc(1, 16, 0, 5, 0, 3, 6, 0, 1, 0, 2, 0, 5))
                                    answers.Add(wire.Receive(3000))

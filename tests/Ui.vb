@@ -25,13 +25,12 @@ Friend Module Ui
 End Module
 
 ''' <summary>
-''' While it lives, answers every MessageBox and MsgBox with Answer and records "caption: text".
+''' While it lives, answers every MessageBox and MsgBox with Yes and records "caption: text".
 ''' </summary>
 Friend Class Dialogs
     Implements IDisposable
 
     Friend ReadOnly Seen As New List(Of String)
-    Friend Answer As DialogResult = DialogResult.Yes
     Private WithEvents Poll As New Timer With {.Interval = 50}
 
     Friend Sub New()
@@ -43,7 +42,7 @@ Friend Class Dialogs
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                 Dim text As Object = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
                 Seen.Add(f.Text & ": " & CStr(text))
-                f.DialogResult = Answer
+                f.DialogResult = DialogResult.Yes
             End If
         Next
     End Sub
