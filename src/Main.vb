@@ -103,12 +103,12 @@ Public Class Main
                     Loop Until (l = RS232.BytesToRead) Or (l > 20)
 
                     ReDim inByte(RS232.BytesToRead - 1)
-                    RS232.Read(inByte, 0, RS232.BytesToRead)
+                    RS232.Read(inByte, 0, inByte.Length)
                     '檢查CRC16
                     If crc.crcCheck(inByte) = True Then
                         Dim i As Integer
                         Dim r As Integer
-                        Dim v As Integer
+                        Dim v As Long
                         Select Case inByte(1)
                             Case 3 ' 讀取參數
                             Case 4 ' 讀取參數
@@ -135,9 +135,8 @@ Public Class Main
                                 lblType.Text = "類型 " + (r + 2).ToString
                                 ' The card number spans two registers with the high word in bytes
                                 ' 9–10 and the low word in bytes 7–8. For example, 00 01 00 02
-                                ' gives 2 * 65536 + 1 = 131073. A high word of 32768 or more
-                                ' overflows Integer, and the Catch then ends the listening loop.
-                                v = (inByte(9) * 256 + inByte(10)) * 65536 + inByte(7) * 256 + inByte(8)
+                                ' gives 2 * 65536 + 1 = 131073.
+                                v = (inByte(9) * 256 + inByte(10)) * 65536L + inByte(7) * 256 + inByte(8)
                                 txtID.Text = v.ToString
                                 v = inByte(11) * 256 + inByte(12)
                                 txtType.Text = v.ToString
@@ -464,7 +463,7 @@ Public Class Main
 
             ReDim inByte(RS232.BytesToRead - 1)
             ' Mono's SerialPort.Read waits for a byte even when asked for none.
-            If inByte.Length > 0 Then RS232.Read(inByte, 0, RS232.BytesToRead)
+            If inByte.Length > 0 Then RS232.Read(inByte, 0, inByte.Length)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "通訊異常", MessageBoxButtons.OK, MessageBoxIcon.Hand)

@@ -47,11 +47,11 @@ Public Class SerialTests
     Public Sub ListenShowsAndAnswersCardAndCommFramesAndDropsABadCrc()
         Using form = ShowMain(), dialogs As New Dialogs, wire As New Wire
             Dim answers As New List(Of Byte())
-            ' Card 131073 (high word 2, low word 1), type 5, registers from offset 5; then a function
+            ' Card 2147614721 (high word 32770, low word 1), type 5, registers from offset 5; then a function
             ' 6 frame, and one whose CRC is wrong.
             Listening(form, Nothing,
                       New Task(Sub()
-                                   wire.Send(WithCrc(1, 16, 0, 5, 0, 3, 6, 0, 1, 0, 2, 0, 5))
+                                   wire.Send(WithCrc(1, 16, 0, 5, 0, 3, 6, 0, 1, 128, 2, 0, 5))
                                    answers.Add(wire.Receive(3000))
                                    wire.Send(WithCrc(1, 6, 0, 9, 1, 2))
                                    answers.Add(wire.Receive(3000))
@@ -60,7 +60,7 @@ Public Class SerialTests
                                    wire.Send(bad)
                                    answers.Add(wire.Receive(1000))
                                End Sub))
-            Assert.Equal("131073", form.txtID.Text)
+            Assert.Equal("2147614721", form.txtID.Text)
             Assert.Equal("5", form.txtType.Text)
             Assert.Equal("卡號 40006、40007", form.lblID.Text)
             Assert.Equal("類型 40008", form.lblType.Text)
