@@ -1,4 +1,4 @@
-' Job 9 on the program run as a process of its own, since Main_FormClosing ends the process.
+' Exit, on the program run as a process of its own, since Main_FormClosing ends the process.
 
 Public Class ExitTests
 

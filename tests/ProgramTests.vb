@@ -1,4 +1,4 @@
-' Jobs 1, 2, 8, 10 and 11 of the program, run in the test process.
+' Start, port and speed boxes, About, the CRC and TimeDelay, run in the test process.
 
 Public Class ProgramTests
 

@@ -1,4 +1,5 @@
-' Jobs 3 to 7 through the stand-in cable, the test playing the module's end.
+' Listening, closing, read, write and reset through the stand-in cable, the test playing the
+' module's end.
 
 Public Class SerialTests
 
