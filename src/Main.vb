@@ -2,7 +2,7 @@ Imports System.IO.Ports
 
 Public Class Main
 
-#Region " Constructor "
+#Region " Serial port "
 
     ''' <summary>
     ''' Nothing until the port is first opened. Each open creates a new SerialPort.
